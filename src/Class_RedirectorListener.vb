@@ -120,6 +120,8 @@ Public Class Class_TCPService
             Try
                 Length = CShort(TCPOut.Receive(Buffer, 0, MainModule.BufferLong, Sockets.SocketFlags.Partial))
             Catch
+                ' A failed receive has nothing to forward; the last length would send old bytes again.
+                Length = 0
             End Try
             ' A length of 0 means nothing to forward, and the thread sleeps 500 ms before trying
             ' again.
@@ -183,6 +185,8 @@ Public Class Class_TCPService
             Try
                 Length = CShort(TCPClient.Receive(Buffer, 0, MainModule.BufferLong, Sockets.SocketFlags.Partial))
             Catch
+                ' A failed receive has nothing to forward; the last length would send old bytes again.
+                Length = 0
             End Try
             If Length <> 0 Then
                 CountDownDTO = DTOReset
@@ -256,8 +260,9 @@ Public Class Class_TCPService
     Private Sub DataTimeOutThread()
         While True
             Try
-                If TCPClient.Poll(50, Sockets.SelectMode.SelectRead) Then CloseLink()
-                If TCPOut.Poll(50, Sockets.SelectMode.SelectRead) Then CloseLink()
+                ' Readable with nothing to read means the other side has closed.
+                If TCPClient.Poll(50, Sockets.SelectMode.SelectRead) And TCPClient.Available = 0 Then CloseLink()
+                If TCPOut.Poll(50, Sockets.SelectMode.SelectRead) And TCPOut.Available = 0 Then CloseLink()
             Catch ex As Exception
 
             End Try
@@ -438,6 +443,7 @@ Public Class Class_TCPListener
                         RaiseEvent NewActive(TmpTCP.Description, TmpTCP)
                         RaiseEvent NewEvent(1, "TCP Connection: From " & TmpIPE.Address.ToString & ":" & Format(TmpIPE.Port, ""))
                     Else
+                        TmpSocket.Close()
                         RaiseEvent NewEvent(1, "TCP Connection: From " & TmpIPE.Address.ToString & ":" & Format(TmpIPE.Port, "") & " Dropped by filter.")
                     End If
                 Else
