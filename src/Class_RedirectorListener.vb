@@ -258,11 +258,14 @@ Public Class Class_TCPService
     ''' link about 30 s after the last forwarded data.
     ''' </summary>
     Private Sub DataTimeOutThread()
+        Dim ClientClosed, OutClosed As Integer
         While True
             Try
-                ' Readable with nothing to read means the other side has closed.
-                If TCPClient.Poll(50, Sockets.SelectMode.SelectRead) And TCPClient.Available = 0 Then CloseLink()
-                If TCPOut.Poll(50, Sockets.SelectMode.SelectRead) And TCPOut.Available = 0 Then CloseLink()
+                ' Readable with nothing to read means the other side has closed, unless a pump took
+                ' the data between Poll and Available, so it must be seen on two passes in a row.
+                If TCPClient.Poll(50, Sockets.SelectMode.SelectRead) And TCPClient.Available = 0 Then ClientClosed += 1 Else ClientClosed = 0
+                If TCPOut.Poll(50, Sockets.SelectMode.SelectRead) And TCPOut.Available = 0 Then OutClosed += 1 Else OutClosed = 0
+                If ClientClosed > 1 Or OutClosed > 1 Then CloseLink()
             Catch ex As Exception
 
             End Try
