@@ -27,10 +27,7 @@ Friend Module DefaultSettingModule
             .TCP_AutoClose = CShort(KeptSetting("TCP_AutoClose", 300))
             .Filter_Mode = CShort(KeptSetting("Filter_Mode", 0))
             .Filter_ItemCount = CInt(KeptSetting("Filter_ItemCount", 0))
-            DefaultFilter.Clear()
-            For i As Integer = 0 To .Filter_ItemCount - 1
-                DefaultFilter.Add(KeptSetting("Filter_" & i, ""))
-            Next
+            LoadList("Filter_", .Filter_ItemCount, DefaultFilter)
         End With
     End Sub
 
@@ -39,9 +36,7 @@ Friend Module DefaultSettingModule
             KeepSetting("TCP_AutoClose", .TCP_AutoClose)
             KeepSetting("Filter_Mode", .Filter_Mode)
             KeepSetting("Filter_ItemCount", .Filter_ItemCount)
-            For i As Integer = 0 To .Filter_ItemCount - 1
-                KeepSetting("Filter_" & i, DefaultFilter(i))
-            Next
+            KeepList("Filter_", .Filter_ItemCount, DefaultFilter)
         End With
     End Sub
 End Module

@@ -38,8 +38,9 @@ Friend Module MainModule
     End Function
 
     ''' <summary>
-    ''' Runs Work on the thread that owns Window. The services report on their own threads; a
-    ''' report that arrives while the window closes is dropped.
+    ''' Runs Work on the thread that owns Window. The services report on their own threads, and a
+    ''' failing report (the window closing, a log that cannot be written) must not end them, so
+    ''' it is dropped.
     ''' </summary>
     Sub RunOnWindow(ByVal Window As Control, ByVal Work As MethodInvoker)
         Try

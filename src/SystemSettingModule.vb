@@ -52,6 +52,22 @@ Friend Module SystemSettingModule
         Return GetSetting("CYLABEX", "Redirector", Key, CStr(DefaultValue))
     End Function
 
+    ''' <summary>
+    ''' Keeps the first Count items of List as Prefix0, Prefix1, ...
+    ''' </summary>
+    Friend Sub KeepList(ByVal Prefix As String, ByVal Count As Integer, ByVal List As ArrayList)
+        For i As Integer = 0 To Count - 1
+            KeepSetting(Prefix & i, List(i))
+        Next
+    End Sub
+
+    Friend Sub LoadList(ByVal Prefix As String, ByVal Count As Integer, ByVal List As ArrayList)
+        List.Clear()
+        For i As Integer = 0 To Count - 1
+            List.Add(KeptSetting(Prefix & i, ""))
+        Next
+    End Sub
+
     Sub Load_SystemSetting()
         With SystemSettingData
             .AutoLoad = CBool(KeptSetting("AutoLoad", False))
@@ -64,10 +80,7 @@ Friend Module SystemSettingModule
             .Log_UDPData = CBool(KeptSetting("Log_UDPData", True))
             .Log_Error = CBool(KeptSetting("Log_Error", True))
             .Log_SystemEvent = CBool(KeptSetting("Log_SystemEvent", True))
-            AutoLoadList.Clear()
-            For i As Integer = 0 To .AutoLoad_Count - 1
-                AutoLoadList.Add(KeptSetting("AutoLoad_" & i, ""))
-            Next
+            LoadList("AutoLoad_", .AutoLoad_Count, AutoLoadList)
         End With
     End Sub
 
@@ -83,9 +96,7 @@ Friend Module SystemSettingModule
             KeepSetting("Log_UDPData", .Log_UDPData)
             KeepSetting("Log_Error", .Log_Error)
             KeepSetting("Log_SystemEvent", .Log_SystemEvent)
-            For i As Integer = 0 To .AutoLoad_Count - 1
-                KeepSetting("AutoLoad_" & i, AutoLoadList(i))
-            Next
+            KeepList("AutoLoad_", .AutoLoad_Count, AutoLoadList)
         End With
     End Sub
 End Module
