@@ -54,7 +54,7 @@ Friend Module MainModule
         Load_DefaultSetting()
         MF = New MainForm
         ' MenuItem14_Click keeps "1" while starting minimized is ticked.
-        MF.MenuItem14.Checked = (GetSetting("CYLABEX", "Redirector", "Minimized", "0") = "1")
+        MF.MenuItem14.Checked = (KeptSetting("Minimized", "0") = "1")
         Application.Run(MF)
     End Sub
 End Module
