@@ -152,13 +152,28 @@ Public Class Class_TCPService
         Dim tmpIPP As New IPEndPoint(tmpIP, tmpPort)
         ' InterNetwork limits the outbound side to IPv4.
         Dim TmpSocket As New Sockets.Socket(Sockets.AddressFamily.InterNetwork, Sockets.SocketType.Stream, Sockets.ProtocolType.Tcp)
-        ' The connection countdown runs only when a positive value was given.
+        ' The connection countdown runs only when a positive value was given. DoEvents first gives
+        ' this thread the message queue that the timer ticks on.
         If CountDownCTO > 0 Then
+            Application.DoEvents()
             ConnectionTimeOut.Enabled = True
         End If
-        TmpSocket.Connect(tmpIPP)
-        ConnectionTimeOut.Enabled = False
+        ' TCPOut is set first for ConnectionTimeOut_Tick, which runs on this thread while it waits
+        ' for the connect. A refused or ended connect closes the link.
         TCPOut = TmpSocket
+        Try
+            Dim Connecting As IAsyncResult = TmpSocket.BeginConnect(tmpIPP, Nothing, Nothing)
+            While Not Connecting.IsCompleted
+                Application.DoEvents()
+                Threading.Thread.Sleep(100)
+            End While
+            TmpSocket.EndConnect(Connecting)
+        Catch ex As Exception
+            If Not WannaStop Then Father.RaiseNewEvent(3, "Service Error.  " & vbCrLf & ex.Message.ToString)
+            CloseLink()
+            Exit Sub
+        End Try
+        ConnectionTimeOut.Enabled = False
         ServiceThreadC.Priority = Threading.ThreadPriority.Lowest
         Father.Host.ThreadArray.Add(ServiceThreadC)
         ServiceThreadC.Start()
@@ -203,7 +218,8 @@ Public Class Class_TCPService
 
     ''' <summary>
     ''' On Error Resume Next lets every step run even if an earlier one fails. Closing the sockets
-    ''' before aborting makes any blocked Receive or Poll in the other threads return.
+    ''' before aborting makes any blocked Receive or Poll in the other threads return. When one of
+    ''' the link's own threads calls this, it is aborted last, after the others.
     ''' </summary>
     Friend Sub CloseLink()
         If WannaStop Then Exit Sub
@@ -217,33 +233,38 @@ Public Class Class_TCPService
         TCPOut.Shutdown(Sockets.SocketShutdown.Both)
         TCPClient.Close()
         TCPOut.Close()
-        If ServiceThread.IsAlive Then
+        Dim Caller As Threading.Thread = Threading.Thread.CurrentThread
+        If ServiceThread.IsAlive And Not ServiceThread Is Caller Then
             ServiceThread.Priority = Threading.ThreadPriority.Highest
             ServiceThread.Abort()
             Father.Host.ThreadArray.Remove(ServiceThread)
         End If
-        If ServiceThreadB.IsAlive Then
+        If ServiceThreadB.IsAlive And Not ServiceThreadB Is Caller Then
             ServiceThreadB.Priority = Threading.ThreadPriority.Highest
             ServiceThreadB.Abort()
             Father.Host.ThreadArray.Remove(ServiceThreadB)
         End If
-        If ServiceThreadC.IsAlive Then
+        If ServiceThreadC.IsAlive And Not ServiceThreadC Is Caller Then
             ServiceThreadC.Priority = Threading.ThreadPriority.Highest
             ServiceThreadC.Abort()
             Father.Host.ThreadArray.Remove(ServiceThreadC)
+        End If
+        If Caller Is ServiceThread Or Caller Is ServiceThreadB Or Caller Is ServiceThreadC Then
+            Father.Host.ThreadArray.Remove(Caller)
+            Caller.Abort()
         End If
     End Sub
 
     ''' <summary>
     ''' While TCPOut is not connected, this counts CountDownCTO down once per second. At zero it
-    ''' closes the link only if both threads are Running.
+    ''' closes the link only while the link thread runs and the reverse thread has not started.
     ''' </summary>
     Private Sub ConnectionTimeOut_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConnectionTimeOut.Tick
         If TCPOut.Connected Then
             ConnectionTimeOut.Enabled = False
         Else
             If CountDownCTO <= 0 Then
-                If ServiceThread.ThreadState = Threading.ThreadState.Running And ServiceThreadB.ThreadState = Threading.ThreadState.Running Then
+                If ServiceThread.ThreadState = Threading.ThreadState.Running And ServiceThreadB.ThreadState = Threading.ThreadState.Unstarted Then
                     CloseLink()
                 End If
             Else
@@ -471,7 +492,8 @@ AbortLoop:
         Catch ex As Exception
         End Try
         ListenerService = Nothing
-        RaiseEvent NewEvent(4, "Service Stopped.")
+        ' A stop that StopService asked for is reported there.
+        If Not WannaStop Then RaiseEvent NewEvent(4, "Service Stopped.")
     End Sub
 
     ''' <summary>

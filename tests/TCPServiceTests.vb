@@ -60,6 +60,61 @@ Public Class TCPServiceTests
     End Sub
 
     <Fact>
+    Public Sub EitherSideResettingEndsTheWholeLinkWithoutRepeatingData()
+        Run(Sub()
+                Dim Window As TCPService = NewTCPWindow(StartEchoServer(ResetAfterAnswer:=True))
+                Window.StartButton.PerformClick()
+                Assert.True(HasEvent(Window.EventList, "Service Started."))
+                Dim Client As Socket = Connect(CInt(Window.ListenPort.Value))
+                Assert.Equal("hello", Talk(Client, "hello"))
+                ' The reset must not bring "hello" again, and the send to the reset server fails on the
+                ' client's pump thread, which must still end the link's other threads.
+                Assert.Null(Talk(Client, "again"))
+                Assert.True(WaitFor(Function() Window.ThreadArray.Count = 0))
+                Window.Close()
+
+                Dim Heard As New Text.StringBuilder
+                Window = NewTCPWindow(StartEchoServer(Heard))
+                Window.StartButton.PerformClick()
+                Assert.True(HasEvent(Window.EventList, "Service Started."))
+                Client = Connect(CInt(Window.ListenPort.Value))
+                Assert.Equal("hello", Talk(Client, "hello"))
+                ' The client resets; the server must not hear "hello" again.
+                Client.LingerState = New LingerOption(True, 0)
+                Client.Close()
+                Assert.True(WaitFor(Function() Window.ThreadArray.Count = 0))
+                Assert.Equal("hello", Heard.ToString())
+                Window.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LinkToAServerThatCannotBeReachedIsClosed()
+        Run(Sub()
+                Dim Window As TCPService = NewTCPWindow(FreePort())
+                Window.StartButton.PerformClick()
+                Assert.True(HasEvent(Window.EventList, "Service Started."))
+                Assert.Null(Talk(Connect(CInt(Window.ListenPort.Value)), "hello"))
+                Assert.True(HasEvent(Window.EventList, "Service Error."))
+                Assert.True(WaitFor(Function() Window.ActiveList.Count = 0 And Window.ThreadArray.Count = 0))
+                Window.Close()
+
+                ' Full's backlog holds only Waiting, so the link's connect waits until the connection
+                ' timeout ends the link.
+                Dim Full As New TcpListener(IPAddress.Loopback, 0)
+                Full.Start(0)
+                Dim Waiting As Socket = Connect(CType(Full.LocalEndpoint, IPEndPoint).Port)
+                Window = NewTCPWindow(CType(Full.LocalEndpoint, IPEndPoint).Port)
+                Window.ConnectionTimeout.Value = 1
+                Window.StartButton.PerformClick()
+                Assert.True(HasEvent(Window.EventList, "Service Started."))
+                Assert.Null(Talk(Connect(CInt(Window.ListenPort.Value)), "hello"))
+                Window.Close()
+                Full.Stop()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ClientMatchedByABlockRuleIsDropped()
         Run(Sub()
                 Dim Window As TCPService = NewTCPWindow(StartEchoServer())

@@ -85,8 +85,10 @@ Friend Module TestWindow
 
     ''' <summary>
     ''' A TCP server on 127.0.0.1 that sends back what each connection sends; returns its port.
+    ''' Heard, when given, gets all it receives. With ResetAfterAnswer it resets each connection
+    ''' after its first answer.
     ''' </summary>
-    Function StartEchoServer() As Integer
+    Function StartEchoServer(Optional ByVal Heard As Text.StringBuilder = Nothing, Optional ByVal ResetAfterAnswer As Boolean = False) As Integer
         Dim Server As New TcpListener(IPAddress.Loopback, 0)
         Server.Start()
         RunInBackground(Sub()
@@ -98,7 +100,13 @@ Friend Module TestWindow
                                                         Do
                                                             Dim Length As Integer = Client.Receive(Buffer)
                                                             If Length = 0 Then Exit Do
+                                                            If Heard IsNot Nothing Then Heard.Append(Text.Encoding.ASCII.GetString(Buffer, 0, Length))
                                                             Client.Send(Buffer, Length, SocketFlags.None)
+                                                            If ResetAfterAnswer Then
+                                                                Client.LingerState = New LingerOption(True, 0)
+                                                                Client.Close()
+                                                                Exit Do
+                                                            End If
                                                         Loop
                                                     Catch ex As SocketException
                                                     End Try
