@@ -31,6 +31,7 @@ Friend Module AutoLoadModule
             Window.DisableSetting()
             Window.StartService()
         Catch ex As Exception
+            ShowError(FileName & vbCrLf & ex.Message, "Cannot Load Service")
             LoadedServices.LoadedUDP.Remove(FileName)
         End Try
     End Sub
@@ -50,6 +51,7 @@ Friend Module AutoLoadModule
             Window.DisableSetting()
             Window.StartService()
         Catch ex As Exception
+            ShowError(FileName & vbCrLf & ex.Message, "Cannot Load Service")
             LoadedServices.LoadedTCP.Remove(FileName)
         End Try
     End Sub

@@ -173,7 +173,8 @@ ServiceStop:
         Catch ex As Exception
         End Try
         SocketLink = Nothing
-        RaiseEvent NewEvent(4, "Service Stopped.")
+        ' A stop that StopService asked for is reported there.
+        If Not WannaStop Then RaiseEvent NewEvent(4, "Service Stopped.")
     End Sub
 
     Friend Sub StopService()

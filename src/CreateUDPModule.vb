@@ -4,7 +4,7 @@ Friend Module CreateUDPModule
 
     ''' <summary>
     ''' LoadedUDP keeps one window per file. The name is added before the form is built and removed
-    ''' again if any step throws, so a failed load can be retried.
+    ''' again if any step throws, and the reason is shown, so a failed load can be retried.
     ''' </summary>
     Public Sub CreateUDPService(ByVal FileName As String, Optional ByVal NewFile As Boolean = False)
         Dim ChildForm As UDPService
@@ -21,6 +21,7 @@ Friend Module CreateUDPModule
             If NewFile Then ChildForm.ApplyDefaultSetting() Else ChildForm.LoadFile()
             ChildForm.Show()
         Catch ex As Exception
+            ShowError(FileName & vbCrLf & ex.Message, "Cannot Load Service")
             LoadedServices.LoadedUDP.Remove(FileName)
         End Try
 
