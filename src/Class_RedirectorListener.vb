@@ -150,24 +150,23 @@ Public Class Class_TCPService
         Dim tmpPort As Integer = Father.OutAddress.Port
         Dim tmpIP As IPAddress = IPAddress.Parse(tmpAddress)
         Dim tmpIPP As New IPEndPoint(tmpIP, tmpPort)
-        ' InterNetwork limits the outbound side to IPv4.
-        Dim TmpSocket As New Sockets.Socket(Sockets.AddressFamily.InterNetwork, Sockets.SocketType.Stream, Sockets.ProtocolType.Tcp)
+        ' InterNetwork limits the outbound side to IPv4. TCPOut is set before the connect for
+        ' ConnectionTimeOut_Tick, which runs on this thread while it waits for the connect.
+        TCPOut = New Sockets.Socket(Sockets.AddressFamily.InterNetwork, Sockets.SocketType.Stream, Sockets.ProtocolType.Tcp)
         ' The connection countdown runs only when a positive value was given. DoEvents first gives
         ' this thread the message queue that the timer ticks on.
         If CountDownCTO > 0 Then
             Application.DoEvents()
             ConnectionTimeOut.Enabled = True
         End If
-        ' TCPOut is set first for ConnectionTimeOut_Tick, which runs on this thread while it waits
-        ' for the connect. A refused or ended connect closes the link.
-        TCPOut = TmpSocket
+        ' A refused or ended connect closes the link.
         Try
-            Dim Connecting As IAsyncResult = TmpSocket.BeginConnect(tmpIPP, Nothing, Nothing)
+            Dim Connecting As IAsyncResult = TCPOut.BeginConnect(tmpIPP, Nothing, Nothing)
             While Not Connecting.IsCompleted
                 Application.DoEvents()
                 Threading.Thread.Sleep(100)
             End While
-            TmpSocket.EndConnect(Connecting)
+            TCPOut.EndConnect(Connecting)
         Catch ex As Exception
             If Not WannaStop Then Father.RaiseNewEvent(3, "Service Error.  " & vbCrLf & ex.Message.ToString)
             CloseLink()
@@ -429,7 +428,6 @@ Public Class Class_TCPListener
         WannaStop = False
         Dim tmpAddress As String
         Dim tmpPort As Integer
-        Dim TmpListener As Sockets.TcpListener
         Dim tmpIPP As IPEndPoint
         Dim tmpIP As IPAddress
         Try
@@ -438,9 +436,8 @@ Public Class Class_TCPListener
             tmpPort = ServiceData.ListenerAddress.Port
             tmpIP = IPAddress.Parse(tmpAddress)
             tmpIPP = New IPEndPoint(tmpIP, tmpPort)
-            TmpListener = New Sockets.TcpListener(tmpIPP)
-            ListenerService = TmpListener
-            TmpListener.Start()
+            ListenerService = New Sockets.TcpListener(tmpIPP)
+            ListenerService.Start()
             RaiseEvent NewEvent(4, "Service Started.")
         Catch ex As Exception
             RaiseEvent NewEvent(3, "Service Error.  " & vbCrLf & ex.Message.ToString)
@@ -501,8 +498,7 @@ AbortLoop:
     ''' </summary>
     Friend Function StartListener() As Boolean
         Try
-            Dim TmpThread As Threading.Thread = New Threading.Thread(AddressOf ServiceThread)
-            ListenerThread = TmpThread
+            ListenerThread = New Threading.Thread(AddressOf ServiceThread)
             ListenerThread.Priority = Threading.ThreadPriority.AboveNormal
             ListenerThread.Start()
             StartListener = True

@@ -86,9 +86,8 @@ Public Class Class_UDPService
             ' This gives replies from the server a destination before any allowed client has sent
             ' data.
             Setting.LastInData = Setting.OutData
-            Dim NewThread As New System.Threading.Thread(AddressOf StartServiceThread)
-            ServiceThread = NewThread
-            With NewThread
+            ServiceThread = New System.Threading.Thread(AddressOf StartServiceThread)
+            With ServiceThread
                 .Priority = ThreadPriority.Lowest
                 .Start()
             End With
@@ -104,17 +103,12 @@ Public Class Class_UDPService
         ' Temp is built from OutData before the loop starts. Equals compares address and port, so
         ' only datagrams from the server's exact port count as replies.
         Dim Temp As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(IPCheckModule.IPConv(Setting.OutData.Address.Address)), Setting.OutData.Port)
-        Dim IP As System.Net.IPAddress = System.Net.IPAddress.Parse(IPCheckModule.IPConv(Setting.OutData.Address.Address))
-        Dim EP As New System.Net.IPEndPoint(IP, Setting.OutData.Port)
         Try
             Dim NewInString As String = IPCheckModule.IPConv(Setting.Address.Address.Address)
             Dim NewPort As Integer = Setting.Address.Port
             Dim NewIP As System.Net.IPAddress = System.Net.IPAddress.Parse(NewInString)
             Dim NewEP As New System.Net.IPEndPoint(NewIP, NewPort)
-            Dim NewSocket As New System.Net.Sockets.UdpClient(NewEP)
-
-
-            SocketLink = NewSocket
+            SocketLink = New System.Net.Sockets.UdpClient(NewEP)
 
             NewInString = IPCheckModule.IPConv(Setting.OutData.Address.Address)
             NewPort = Setting.OutData.Port
@@ -134,12 +128,11 @@ Public Class Class_UDPService
         While True
             Windows.Forms.Application.DoEvents()
             Try
-                Dim InServerEndpoint As New IPEndPoint(System.Net.IPAddress.Any, 0)
+                Dim GotIP As New IPEndPoint(System.Net.IPAddress.Any, 0)
 
                 ' Receive blocks until a datagram arrives. Closing the socket from StopService
                 ' makes it throw, which is what ends the loop.
-                Dim GotData() As Byte = SocketLink.Receive(InServerEndpoint)
-                Dim GotIP As IPEndPoint = InServerEndpoint
+                Dim GotData() As Byte = SocketLink.Receive(GotIP)
                 If GotIP.Equals(Temp) Then
                     ' UBound plus 1 is the byte count, e.g. a 512-byte datagram has UBound 511.
                     SocketLink.Send(GotData, UBound(GotData) + 1, Setting.LastInData)

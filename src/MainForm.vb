@@ -17,9 +17,8 @@ Partial Public Class MainForm
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         ' An already loaded About window is reused, restored from minimized and shown again.
         If AboutLoaded = False Then
-            Dim AW As New About
-            AW.MdiParent = MF
-            AboutWindow = AW
+            AboutWindow = New About
+            AboutWindow.MdiParent = MF
         End If
         AboutWindow.WindowState = FormWindowState.Normal
         AboutWindow.Show()
@@ -141,9 +140,8 @@ Partial Public Class MainForm
 
     Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
         If AboutFamilyLoaded = False Then
-            Dim AFW As New AboutFamily
-            AFW.MdiParent = MF
-            AboutFamilyWindow = AFW
+            AboutFamilyWindow = New AboutFamily
+            AboutFamilyWindow.MdiParent = MF
         End If
         AboutFamilyWindow.WindowState = FormWindowState.Normal
         AboutFamilyWindow.Show()

@@ -14,13 +14,10 @@ Friend Module ShowModule
             If Window.CheckBox1.Checked = False Then Window.GroupBox1.Visible = False
             Window.ListBox1.Items.Clear()
             If Not SystemSettingData.AutoLoad_Count = 0 Then
-                Dim ServerConfigurationFileName As String
-                For Each obj As Object In AutoLoadList
-                    ServerConfigurationFileName = CStr(obj)
+                For Each ServerConfigurationFileName As String In AutoLoadList
                     ' Null characters and trailing spaces are stripped so padded file names show
                     ' as plain text.
-                    Dim ServerConfigurationFileName_Convert As String = RTrim(Replace(ServerConfigurationFileName, vbNullChar, ""))
-                    Window.ListBox1.Items.Add(ServerConfigurationFileName_Convert)
+                    Window.ListBox1.Items.Add(RTrim(Replace(ServerConfigurationFileName, vbNullChar, "")))
                 Next
             End If
 
@@ -53,10 +50,8 @@ Friend Module ShowModule
     End Sub
     Sub ShowDefaultSetting()
         If Not DefaultSettingLoaded Then
-            Dim Window As New DefaultSetting
-            Window.MdiParent = MF
-
-            DefaultSettingWindow = Window
+            DefaultSettingWindow = New DefaultSetting
+            DefaultSettingWindow.MdiParent = MF
         End If
         DefaultSettingWindow.WindowState = System.Windows.Forms.FormWindowState.Normal
         DefaultSettingWindow.Show()
