@@ -3,7 +3,7 @@ Friend Module AutoLoadModule
         Dim i As Integer
         ' Runs by the saved count, so AutoLoadList must hold at least AutoLoad_Count entries.
         For i = 0 To SystemSettingData.AutoLoad_Count - 1
-            Dim ServerConfigurationFileName As String = CStr(AutoLoadList.Item(i))
+            Dim ServerConfigurationFileName As String = AutoLoadList.Item(i)
             ' The service type comes from the last three characters; other names are skipped.
             If Right(ServerConfigurationFileName, 3) = "URD" Then
                 RunUDPService(ServerConfigurationFileName)

@@ -168,7 +168,7 @@ Public Class Class_TCPService
             End While
             TCPOut.EndConnect(Connecting)
         Catch ex As Exception
-            If Not WannaStop Then Father.RaiseNewEvent(3, "Service Error.  " & vbCrLf & ex.Message.ToString)
+            If Not WannaStop Then Father.RaiseNewEvent(3, "Service Error.  " & vbCrLf & ex.Message)
             CloseLink()
             Exit Sub
         End Try
@@ -186,7 +186,7 @@ Public Class Class_TCPService
             ServiceThreadB.Start()
         Catch ex As Exception
             If Not WannaStop Then
-                Father.RaiseNewEvent(3, "Service Error.  " & vbCrLf & ex.Message.ToString)
+                Father.RaiseNewEvent(3, "Service Error.  " & vbCrLf & ex.Message)
                 Exit Sub
             End If
         End Try
@@ -440,7 +440,7 @@ Public Class Class_TCPListener
             ListenerService.Start()
             RaiseEvent NewEvent(4, "Service Started.")
         Catch ex As Exception
-            RaiseEvent NewEvent(3, "Service Error.  " & vbCrLf & ex.Message.ToString)
+            RaiseEvent NewEvent(3, "Service Error.  " & vbCrLf & ex.Message)
             GoTo AbortLoop
         End Try
         While True
@@ -476,7 +476,7 @@ Public Class Class_TCPListener
                 End If
             Catch ex As Exception
                 If Not WannaStop Then
-                    RaiseEvent NewEvent(3, "Service Error.  " & vbCrLf & ex.Message.ToString)
+                    RaiseEvent NewEvent(3, "Service Error.  " & vbCrLf & ex.Message)
                 End If
                 GoTo AbortLoop
             End Try

@@ -119,7 +119,7 @@ Public Class Class_UDPService
 
             RaiseEvent NewEvent(4, "Service Started.")
         Catch ex As Exception
-            RaiseEvent NewEvent(3, "Service Error.  " & vbNewLine & ex.Message.ToString)
+            RaiseEvent NewEvent(3, "Service Error.  " & vbNewLine & ex.Message)
             ' If binding failed, SocketLink may be Nothing. The Close in ServiceStop then throws
             ' and its empty Catch absorbs that.
             GoTo ServiceStop
@@ -153,7 +153,7 @@ Public Class Class_UDPService
                 ' WannaStop is true when StopService closed the socket, so that exception is not
                 ' reported as an error.
                 If WannaStop = False Then
-                    RaiseEvent NewEvent(3, "Service Error.  " & vbNewLine & ex.Message.ToString)
+                    RaiseEvent NewEvent(3, "Service Error.  " & vbNewLine & ex.Message)
 
                 End If
                 GoTo ServiceStop

@@ -33,7 +33,7 @@ Public Class FilterRule
         Else
             If IPOne.Checked AndAlso Not ValidIPs(IPFrom.Text) Then Exit Sub
             If IPRange.Checked AndAlso Not ValidIPs(IPFrom.Text, IPTo.Text) Then Exit Sub
-            Rule = "IP: " & RulePart(IPAny.Checked, IPRange.Checked, IPFrom.Text, IPTo.Text) & " Port: " & RulePart(PortAny.Checked, PortRange.Checked, CStr(PortFrom.Value), CStr(PortTo.Value))
+            Rule = "IP: " & RulePart(IPAny.Checked, IPRange.Checked, IPFrom.Text, IPTo.Text) & " Port: " & RulePart(PortAny.Checked, PortRange.Checked, PortFrom.Value, PortTo.Value)
         End If
         DialogResult = DialogResult.OK
     End Sub

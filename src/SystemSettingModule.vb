@@ -45,11 +45,11 @@ Friend Module SystemSettingModule
     ''' Both settings are kept where MenuItem14_Click keeps "Minimized".
     ''' </summary>
     Friend Sub KeepSetting(ByVal Key As String, ByVal Value As Object)
-        SaveSetting("CYLABEX", "Redirector", Key, CStr(Value))
+        SaveSetting("CYLABEX", "Redirector", Key, Value)
     End Sub
 
     Friend Function KeptSetting(ByVal Key As String, ByVal DefaultValue As Object) As String
-        Return GetSetting("CYLABEX", "Redirector", Key, CStr(DefaultValue))
+        Return GetSetting("CYLABEX", "Redirector", Key, DefaultValue)
     End Function
 
     ''' <summary>
