@@ -100,9 +100,9 @@ Public Class Class_UDPService
     Private Sub StartServiceThread()
         WannaStop = False
         RaiseEvent NewEvent(4, "Service Starting...")
-        ' Temp is built from OutData before the loop starts. Equals compares address and port, so
-        ' only datagrams from the server's exact port count as replies.
-        Dim Temp As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(IPCheckModule.IPConv(Setting.OutData.Address.Address)), Setting.OutData.Port)
+        ' ServerIP is built from OutData before the loop starts. Equals compares address and port,
+        ' so only datagrams from the server's exact port count as replies.
+        Dim ServerIP As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(IPCheckModule.IPConv(Setting.OutData.Address.Address)), Setting.OutData.Port)
         Try
             Dim NewInString As String = IPCheckModule.IPConv(Setting.Address.Address.Address)
             Dim NewPort As Integer = Setting.Address.Port
@@ -133,7 +133,7 @@ Public Class Class_UDPService
                 ' Receive blocks until a datagram arrives. Closing the socket from StopService
                 ' makes it throw, which is what ends the loop.
                 Dim GotData() As Byte = SocketLink.Receive(GotIP)
-                If GotIP.Equals(Temp) Then
+                If GotIP.Equals(ServerIP) Then
                     ' UBound plus 1 is the byte count, e.g. a 512-byte datagram has UBound 511.
                     SocketLink.Send(GotData, UBound(GotData) + 1, Setting.LastInData)
                     RaiseEvent NewEvent(2, "UDP Data: From " & GotIP.Address.ToString & ":" & Format(GotIP.Port) & " To " & Setting.LastInData.Address.ToString & ":" & Format(Setting.LastInData.Port))

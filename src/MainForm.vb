@@ -63,11 +63,11 @@ Partial Public Class MainForm
             Case "Load from File"
                 ClickFile()
             Case "Default Setting"
-                mnu_DefaultSetting()
+                ClickDefaultSetting()
         End Select
     End Sub
 
-    Private Sub mnu_DefaultSetting()
+    Private Sub ClickDefaultSetting()
         ShowDefaultSetting()
         ' Shrinking and restoring the width by one pixel forces a resize and layout pass after the
         ' child window opens, with the size left unchanged.
@@ -77,7 +77,7 @@ Partial Public Class MainForm
 
     'DefaultSetting
     Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
-        mnu_DefaultSetting()
+        ClickDefaultSetting()
     End Sub
 
     'ShowOption
